@@ -34,7 +34,7 @@ Public Class DartHitCollection
     ''' Counts hits with the same base value and ring. A SingleInside and a SingleOutside of the
     ''' same number are not counted together.
     ''' </summary>
-    Default Public ReadOnly Property CountForHit(ByVal hit As DartHit) As Integer
+    Public ReadOnly Property CountForHit(ByVal hit As DartHit) As Integer
         Get
             Dim retVal As Integer
             For Each curHit In Me
@@ -50,7 +50,7 @@ Public Class DartHitCollection
         MyBase.New()
     End Sub
 
-    Public Sub New(ByVal items() As DartHit)
+    Public Sub New(ByVal ParamArray items() As DartHit)
         For Each itm In items
             Me.Add(itm)
         Next

@@ -60,4 +60,29 @@ Partial Public Class MainPage
     '''</summary>
     Friend WithEvents txtResult As Global.System.Windows.Controls.TextBlock
     
+    Private _contentLoaded As Boolean
+    
+    '''<summary>
+    '''InitializeComponent
+    '''</summary>
+    <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+    Public Sub InitializeComponent()
+        If _contentLoaded Then
+            Return
+        End If
+        _contentLoaded = True
+        Global.System.Windows.Application.LoadComponent(Me, New Global.System.Uri("/DartTrainerApp;component/MainPage.xaml", Global.System.UriKind.Relative))
+        Me.LayoutRoot = CType(Me.FindName("LayoutRoot"), Global.System.Windows.Controls.Grid)
+        Me.MainPanel = CType(Me.FindName("MainPanel"), Global.System.Windows.Controls.StackPanel)
+        Me.pnlboard = CType(Me.FindName("pnlboard"), Global.System.Windows.Controls.Canvas)
+        Me.imgDart1 = CType(Me.FindName("imgDart1"), Global.System.Windows.Controls.Image)
+        Me.imgDart2 = CType(Me.FindName("imgDart2"), Global.System.Windows.Controls.Image)
+        Me.imgDart3 = CType(Me.FindName("imgDart3"), Global.System.Windows.Controls.Image)
+        Me.StatPanel = CType(Me.FindName("StatPanel"), Global.System.Windows.Controls.StackPanel)
+        Me.txtOut = CType(Me.FindName("txtOut"), Global.System.Windows.Controls.TextBlock)
+        Me.txtScore = CType(Me.FindName("txtScore"), Global.System.Windows.Controls.TextBlock)
+        Me.txtHits = CType(Me.FindName("txtHits"), Global.System.Windows.Controls.TextBlock)
+        Me.txtResult = CType(Me.FindName("txtResult"), Global.System.Windows.Controls.TextBlock)
+    End Sub
+    
 End Class
