@@ -39,12 +39,12 @@ Friend Class PhoneDriver
     ''' <summary>
     ''' Sets the target where the page reads it, then throws a dart at each point in turn.
     ''' </summary>
-    Public Sub Play(ByVal target As Integer, ByVal ParamArray points() As Double)
+    Public Sub Play(ByVal target As Integer, ByVal ParamArray points() As Integer)
         Find(Of TextBlock)("txtOut").Text = target.ToString
         Tap(points)
     End Sub
 
-    Public Sub Tap(ByVal ParamArray points() As Double)
+    Public Sub Tap(ByVal ParamArray points() As Integer)
         For i = 0 To points.Length - 1 Step 2
             Find(Of UIElement)("pnlboard").RaiseMouseLeftButtonDown(New Point(points(i), points(i + 1)))
         Next
