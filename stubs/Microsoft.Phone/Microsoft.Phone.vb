@@ -176,7 +176,6 @@ Namespace Microsoft.Phone.Controls
     End Class
 
     Public Enum PageOrientation
-        None
         Portrait
         Landscape
         PortraitUp
@@ -186,8 +185,6 @@ Namespace Microsoft.Phone.Controls
     End Enum
 
     Public Enum SupportedPageOrientation
-        Portrait
-        Landscape
         PortraitOrLandscape
     End Enum
 
@@ -278,7 +275,6 @@ Namespace System.Windows.Navigation
         Inherits EventArgs
         Public ReadOnly Property Uri As Uri
         Public ReadOnly Property Exception As Exception
-        Public Property Handled As Boolean
 
         Public Sub New(ByVal uri As Uri, ByVal exception As Exception)
             Me.Uri = uri

@@ -182,7 +182,6 @@ Namespace System.Windows
     End Enum
 
     Public Enum MessageBoxResult
-        None
         OK
     End Enum
 
