@@ -20,6 +20,7 @@ Namespace Microsoft.Phone.Controls
         ''' </summary>
         Private _BackStack As New List(Of JournalEntry)
         Private _Current As JournalEntry
+        Private _NavigationService As New NavigationService(Me)
         Public Event Navigated As EventHandler(Of NavigationEventArgs)
         Public Event NavigationFailed As EventHandler(Of NavigationFailedEventArgs)
 
@@ -43,7 +44,7 @@ Namespace Microsoft.Phone.Controls
         ''' NavigationFailed.
         ''' </summary>
         Public Function Navigate(ByVal source As Uri) As Boolean
-            If Application.Current.GetType.Assembly.GetManifestResourceInfo(source.OriginalString.TrimStart("/"c)) Is Nothing Then
+            If Application.Current.GetType.Assembly.GetManifestResourceInfo(PageResource(source)) Is Nothing Then
                 RaiseEvent NavigationFailed(Me, New NavigationFailedEventArgs(source, New InvalidOperationException("No page at " & source.OriginalString)))
                 Return False
             End If
@@ -99,7 +100,7 @@ Namespace Microsoft.Phone.Controls
                 entry.Page = CreatePage(entry.Source)
                 If entry.State IsNot Nothing Then entry.Page._State = entry.State
             End If
-            entry.Page._NavigationService = New NavigationService(Me)
+            entry.Page._NavigationService = _NavigationService
             _Current = entry
             Dim args As New NavigationEventArgs(entry.Source, entry.Page)
             RaiseEvent Navigated(Me, args)
@@ -107,12 +108,19 @@ Namespace Microsoft.Phone.Controls
         End Sub
 
         ''' <summary>
+        ''' The name that the app's build gives the XAML of the page at the uri.
+        ''' </summary>
+        Private Shared Function PageResource(ByVal source As Uri) As String
+            Return source.OriginalString.TrimStart("/"c)
+        End Function
+
+        ''' <summary>
         ''' Creates the x:Class of the page's XAML, a class in the namespace of the app's own.
         ''' </summary>
         Private Function CreatePage(ByVal source As Uri) As PhoneApplicationPage
             Dim app = Application.Current.GetType
             Dim className As String
-            Using stream = app.Assembly.GetManifestResourceStream(source.OriginalString.TrimStart("/"c))
+            Using stream = app.Assembly.GetManifestResourceStream(PageResource(source))
                 className = XDocument.Load(stream).Root.Attribute(XName.Get("Class", XamlLanguage.Xaml2006Namespace)).Value
             End Using
             Dim flags = BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.DoNotWrapExceptions
