@@ -153,7 +153,7 @@ Public Class MainPage
                     ' The first dart left the route. Below, check whether the remaining score
                     ' still has a finish in the two darts left.
                     txtResult.Text = My.Resources.AppResources.MsgSecondDartWarning
-                    If CInt(txtOut.Text) - hits.TotalValue <= 40 Then
+                    If CInt(txtOut.Text) - hits.TotalValue <= 40 AndAlso CInt(txtOut.Text) - hits.TotalValue > 1 Then
                         txtResult.Text &= My.Resources.AppResources.MsgSecondDartOutAvailable
                     ElseIf CType(Application.Current, App).Outs.ContainsKey(CInt(txtOut.Text) - hits.TotalValue) Then
                         AltOut = CType(Application.Current, App).Outs(CInt(txtOut.Text) - hits.TotalValue)
@@ -181,9 +181,9 @@ Public Class MainPage
         Dim dx = Math.Abs(c.X - pt.X)
         Dim dy = Math.Abs(c.Y - pt.Y)
 
-        ' Rounded to whole pixels. A tap on the centre gives 0, which is handled first because dh
-        ' is a divisor below.
-        Dim dh As Integer = CInt(Math.Sqrt(Math.Pow(dx, 2) + Math.Pow(dy, 2)))
+        ' Unrounded, so dy / dh stays within the range of Acos and Asin below. A tap on the centre
+        ' gives 0, which is handled first because dh is a divisor below.
+        Dim dh As Double = Math.Sqrt(Math.Pow(dx, 2) + Math.Pow(dy, 2))
         Dim q As Integer
 
         If dh = 0 Then
@@ -205,7 +205,7 @@ Public Class MainPage
 
         ' Rings by distance: 0-12 bull, 13-33 outer bull, 101-115 treble, 165-180 double. Anything
         ' else inside 180 is a single.
-        Select Case dh
+        Select Case CInt(dh)
             Case 0 To 12
                 hits.Add(New DartHit(25, DartHit.MultiplierValues.Double))
             Case 13 To 33

@@ -51,14 +51,15 @@ Public Class LifetimeTests
         Dim screen As New StringWriter
         Dim console = System.Console.Out
         System.Console.SetOut(screen)
+        Dim board = phone.Find(Of UIElement)("pnlboard")
+        AddHandler board.MouseLeftButtonDown, Sub(sender, e) Throw New InvalidOperationException("The touch failed.")
         Try
-            ' Straight above the centre, 100.4 pixels out: CalculateHit overflows.
-            phone.Find(Of UIElement)("pnlboard").RaiseMouseLeftButtonDown(New Point(240, 139.6))
+            board.RaiseMouseLeftButtonDown(New Point(240, 240))
         Finally
             System.Console.SetOut(console)
         End Try
 
-        Assert.IsType(Of OverflowException)(reached.ExceptionObject)
+        Assert.IsType(Of InvalidOperationException)(reached.ExceptionObject)
         Assert.True(reached.Handled)
         Assert.StartsWith("[message box] Error: " & reached.ExceptionObject.Message, screen.ToString)
     End Sub

@@ -34,10 +34,12 @@ Public Class TurnTests
     <InlineData(240, 348, "Triple 3")>
     <InlineData(207, 343, "Triple 19")>
     <InlineData(101, 341, "Double 16")>
+    <InlineData(240, 139.6, "Single 20")>
     <InlineData(240, 50, "")>
-    Public Sub TapBecomesTheHitOfItsRingAndSector(ByVal x As Integer, ByVal y As Integer, ByVal hit As String)
+    Public Sub TapBecomesTheHitOfItsRingAndSector(ByVal x As Double, ByVal y As Double, ByVal hit As String)
         Dim phone As New PhoneDriver
-        phone.Play(170, x, y)
+        phone.Play(170)
+        phone.Find(Of UIElement)("pnlboard").RaiseMouseLeftButtonDown(New Point(x, y))
 
         Assert.Equal(hit, phone.Text("txtHits").Trim)
     End Sub
@@ -125,6 +127,7 @@ Public Class TurnTests
     <InlineData(57, "MsgSecondDartWarning+MsgSecondDartOutAvailable", 0, 240, 150)>
     <InlineData(100, "MsgSecondDartWarning+MsgSecondDartAlternateOut", 48, 240, 150)>
     <InlineData(170, "MsgSecondDartWarning+MsgSecondDartNoOutAvailable", 0, 240, 150)>
+    <InlineData(61, "MsgSecondDartWarning+MsgSecondDartNoOutAvailable", 0, 240, 132)>
     <InlineData(170, "MsgSecondDartWarning+MsgSecondDartNoOutAvailable", 0, 268, 154)>
     <InlineData(170, "MsgFinalDart", 120, 240, 132, 240, 132)>
     Public Sub EachStageGetsItsHint(ByVal target As Integer, ByVal hint As String, ByVal arg As Integer, ByVal ParamArray points() As Integer)
