@@ -393,19 +393,19 @@ Public Class MainPage
     End Sub
 
     Private Sub AddApplicationButtons()
-        ' The Add order fixes the button indexes used elsewhere: btnText 0, btnRestart 1, btnHints
+        ' The Add order fixes the button indexes used elsewhere: btnUndo 0, btnRestart 1, btnHints
         ' 2.
-        Dim btnText, btnHints, btnRestart As ApplicationBarIconButton
+        Dim btnUndo, btnHints, btnRestart As ApplicationBarIconButton
         Dim btnMenuOut As ApplicationBarMenuItem
 
-        btnText = New ApplicationBarIconButton
-        With btnText
+        btnUndo = New ApplicationBarIconButton
+        With btnUndo
             .IconUri = New Uri("/Images/appbar.cancel.rest.png", UriKind.Relative)
             .Text = My.Resources.AppResources.MainPageCancelButton
         End With
 
-        AddHandler btnText.Click, AddressOf UndoButton_Click
-        ApplicationBar.Buttons.Add(btnText)
+        AddHandler btnUndo.Click, AddressOf UndoButton_Click
+        ApplicationBar.Buttons.Add(btnUndo)
 
         btnRestart = New ApplicationBarIconButton
         With btnRestart
