@@ -127,24 +127,24 @@ Public Class MainPage
     Private Sub HintButton_Click(ByVal s As Object, ByVal e As EventArgs)
         ' The standard route for the target. Restart only picks targets that Outs contains, so
         ' this lookup finds a key.
-        Dim prevhits As DartHitCollection = CType(Application.Current, App).Outs(CInt(txtOut.Text))
+        Dim standardOut As DartHitCollection = CType(Application.Current, App).Outs(CInt(txtOut.Text))
 
         Select Case hits.Count
             Case 0
-                If prevhits.Count = 1 Then
+                If standardOut.Count = 1 Then
                     txtResult.Text = My.Resources.AppResources.MsgTakeYourOut
                 Else
                     ' Shows what should be left after the route's first dart.
-                    txtResult.Text = String.Format(My.Resources.AppResources.MsgFirstDartMessage, CInt(txtOut.Text) - prevhits(0).Value)
+                    txtResult.Text = String.Format(My.Resources.AppResources.MsgFirstDartMessage, CInt(txtOut.Text) - standardOut(0).Value)
                 End If
 
             Case 1
                 ' The first dart followed the route, so hint along the route's next step.
-                If hits(0).BaseValue = prevhits(0).BaseValue AndAlso hits(0).Multiplier = prevhits(0).Multiplier Then
-                    If prevhits.Count = 2 Then
+                If hits(0).BaseValue = standardOut(0).BaseValue AndAlso hits(0).Multiplier = standardOut(0).Multiplier Then
+                    If standardOut.Count = 2 Then
                         txtResult.Text = My.Resources.AppResources.MsgTakeYourOut
                     Else
-                        txtResult.Text = String.Format(My.Resources.AppResources.MsgSecondDartMessage, CInt(txtOut.Text) - prevhits(0).Value - prevhits(1).Value)
+                        txtResult.Text = String.Format(My.Resources.AppResources.MsgSecondDartMessage, CInt(txtOut.Text) - standardOut(0).Value - standardOut(1).Value)
                     End If
 
                 Else
